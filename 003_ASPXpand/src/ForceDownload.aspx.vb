@@ -1,0 +1,27 @@
+Imports Aspose.ASPXpand
+
+Public Class frmForceDownload
+    Inherits System.Web.UI.Page
+
+#Region " Web Form Designer Generated Code "
+
+    'This call is required by the Web Form Designer.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+
+    End Sub
+    Private Sub Page_Init(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Init
+        'CODEGEN: This method call is required by the Web Form Designer
+        'Do not modify it using the code editor.
+        InitializeComponent()
+    End Sub
+
+#End Region
+
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        'Force download of a file
+        DataUtil.ForceDownload(Me, Me.MapPath("TopSecret.zip"), "TopSecret.zip", "Zip / WinZip", False)
+
+    End Sub
+
+End Class
