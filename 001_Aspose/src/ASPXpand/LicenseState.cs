@@ -1,0 +1,11 @@
+namespace Aspose.ASPXpand
+{
+	/// <summary>
+	/// Whether a licence has been set and accepted.
+	/// </summary>
+	internal enum LicenseState
+	{
+		Licensed,
+		UnLicensed
+	}
+}
