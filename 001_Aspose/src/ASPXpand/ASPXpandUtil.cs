@@ -147,10 +147,12 @@ namespace Aspose.ASPXpand
 				if (!scriptBlock.Trim().StartsWith(";")) scriptBlock += ";";
 
 				// Attributes.Add replaces an existing value, so the new block is joined to the old
-				// one to keep earlier handlers: "a();" then "b();" give "a();b();".
+				// one to keep earlier handlers: "a();" then "b();" give "a();b();". Attributes are
+				// kept in view state, so a block already there (set again on a postback) is not
+				// joined twice.
 				if ( webControl.Attributes[eventName] == null )
 					webControl.Attributes.Add(eventName, scriptBlock);
-				else
+				else if (webControl.Attributes[eventName].IndexOf(scriptBlock) < 0)
 					webControl.Attributes.Add(eventName, webControl.Attributes[eventName].ToString()+scriptBlock);
 			}
 

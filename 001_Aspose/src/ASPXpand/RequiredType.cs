@@ -1,0 +1,11 @@
+namespace Aspose.ASPXpand
+{
+	/// <summary>
+	/// The kinds of value that SetRequiredField checks for.
+	/// </summary>
+	public enum RequiredType
+	{
+		rtStandard,
+		rtZipCode
+	}
+}

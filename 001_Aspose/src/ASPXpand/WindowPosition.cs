@@ -1,0 +1,11 @@
+namespace Aspose.ASPXpand
+{
+	/// <summary>
+	/// Where MoveWindow puts the window.
+	/// </summary>
+	public enum WindowPosition
+	{
+		Center,
+		Left
+	}
+}
