@@ -57,11 +57,11 @@ namespace ASPXpandSharp
 			WebUtil.ForceUpperCase(this);
 			// The order of the ID array is the tab order. Entries are matched by control ID
 			// string, so renaming a control means updating this list.
-			WebUtil.SetupTabOrder(this, new string[]{"txtDE1", "txtDE2","txtDE3","txtDE4","txtDE5","txtDE6", "cmbDE1", "txtDE7", "txtDE8","cmbDE2", " cmdDE1"}, Color.LightYellow, false);
+			WebUtil.SetupTabOrder(this, new string[]{"txtDE1", "txtDE2","txtDE3","txtDE4","txtDE5","txtDE6", "cmbDE1", "txtDE7", "txtDE8","cmbDE2", "cmdDE1"}, Color.LightYellow, false);
 			// Both required-field hints are set up here. Server-side, cmdDE1_Click checks only the
 			// last name for emptiness.
-			WebUtil.SetRequiredField(this, txtDE2, RequiredType.DE2, "Do not forget to enter a LAST NAME!", false);
-			WebUtil.SetRequiredField(this, txtDE7, RequiredType.DE7, "Do not forget to enter a Zip Code!", false);
+			WebUtil.SetRequiredField(this, txtDE2, RequiredType.rtStandard, "Do not forget to enter a LAST NAME!", false);
+			WebUtil.SetRequiredField(this, txtDE7, RequiredType.rtZipCode, "Do not forget to enter a Zip Code!", false);
 			WebUtil.SetMask(this, txtDE3, "(###) ###-#### X###");
 			WebUtil.SetMask(this, txtDE4, "##/##/####");
 			WebUtil.SetupForNumberOnly(txtDE7, false, true);
