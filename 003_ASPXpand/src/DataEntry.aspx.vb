@@ -60,7 +60,7 @@ Public Class frmDataEntry
 
         'Setup the TAB ORDER among fields. 
         WebUtil.SetupTabOrder(Me, New String() {"txtDE1", "txtDE2", "txtDE3", "txtDE4", _
-            "txtDE5", "txtDE6", "cmbDE1", "txtDE7", "txtDE8", "cmbDE2", " cmdDE1"}, Color.LightYellow, False)
+            "txtDE5", "txtDE6", "cmbDE1", "txtDE7", "txtDE8", "cmbDE2", "cmdDE1"}, Color.LightYellow, False)
 
         'Set this field as a required field (Last Name)
         WebUtil.SetRequiredField(Me, txtDE2, RequiredType.rtStandard, "Do not forget to enter a LAST NAME!", False)

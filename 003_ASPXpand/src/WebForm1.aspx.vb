@@ -66,8 +66,8 @@ Public Class frmChild
         'This will also display a confirm before closing
         'This will also execute a JavaScript code on postback
         WebUtil.ClosePage(Me, "Watch the bottom Text Box!", _
-         "opener.document.Form1.txtVF5.value = 'Changed from Child' " & _
-         "opener.document.Form1.txtVF5.focus() " & _
+         "opener.document.Form1.txtVF5.value = 'Changed from Child'; " & _
+         "opener.document.Form1.txtVF5.focus(); " & _
          "opener.document.Form1.txtVF5.select()")
 
     End Sub
