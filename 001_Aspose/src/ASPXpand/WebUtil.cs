@@ -54,6 +54,15 @@ namespace Aspose.ASPXpand
 				+ "','_blank','width=" + width + ",height=" + height + "," + Feature("resizable", resizable) + "');";
 		}
 
+		private static string ClientIDList(WebControl[] fields)
+		{
+			// The client IDs as the items of a script array: 'a','b'.
+			string[] ids = new string[fields.Length];
+			for (int i = 0; i < fields.Length; i++)
+				ids[i] = "'" + fields[i].ClientID + "'";
+			return String.Join(",", ids);
+		}
+
 		private static void SetEnabled(ControlCollection controls, bool enabled)
 		{
 			foreach (Control control in controls)
@@ -586,10 +595,7 @@ namespace Aspose.ASPXpand
 		/// <param name="resizable">Whether the dialog can be resized.</param>
 		public static void OpenModalForm(Page page, string url, int width, int height, WebControl[] fields, bool resizable)
 		{
-			string[] ids = new string[fields.Length];
-			for (int i = 0; i < fields.Length; i++)
-				ids[i] = fields[i].ClientID;
-			ASPXpandUtil.AppendJavaScript(page, "window.ModalFormFields=['" + String.Join("','", ids) + "'];"
+			ASPXpandUtil.AppendJavaScript(page, "window.ModalFormFields=[" + ClientIDList(fields) + "];"
 				+ DialogScript("showModalDialog", url, width, height, resizable), "ShowDialog", true);
 		}
 
@@ -602,13 +608,10 @@ namespace Aspose.ASPXpand
 		/// <param name="fields">The fields of this dialog.</param>
 		public static void PrepareFormInDialog(Page page, WebControl[] fields)
 		{
-			string[] ids = new string[fields.Length];
-			for (int i = 0; i < fields.Length; i++)
-				ids[i] = fields[i].ClientID;
 			// A popup opened in place of a dialog has no dialogArguments, so the opener stands in.
 			ASPXpandUtil.AppendJavaScript(page,
 				"(function(){var o=window.dialogArguments||window.opener;if(!window.dialogArguments)window.dialogArguments=o;"
-				+ "if(!o||!o.ModalFormFields)return;var mine=['" + String.Join("','", ids) + "'],theirs=o.ModalFormFields;"
+				+ "if(!o||!o.ModalFormFields)return;var mine=[" + ClientIDList(fields) + "],theirs=o.ModalFormFields;"
 				+ "function get(c){return c.tagName=='SELECT'?(c.selectedIndex<0?'':c.options[c.selectedIndex].text):c.value;}"
 				+ "function put(c,v){if(c.tagName!='SELECT'){c.value=v;return;}for(var i=0;i<c.options.length;i++)if(c.options[i].text==v||c.options[i].value==v){c.selectedIndex=i;return;}}"
 				+ "function copy(back){for(var i=0;i<mine.length&&i<theirs.length;i++){var a=document.getElementById(mine[i]),b=o.document.getElementById(theirs[i]);"
