@@ -32,7 +32,7 @@ namespace Aspose.ASPXpand.Tests
 		[InlineData("word", "&name=people.doc", "application/vnd.word", "people.doc")]
 		[InlineData("html", "", "application/vnd.html", "Grid.html")]
 		[InlineData("html", "&name=people.htm", "application/vnd.html", "people.htm")]
-		public void ExportsSendTheGridWithItsTextBoxesAsText(string job, string name, string type, string file)
+		public void ExportsSendTheGridWithItsControlsAsText(string job, string name, string type, string file)
 		{
 			SitePage page = site.Get("Jobs.aspx?job=" + job + name);
 
@@ -40,7 +40,9 @@ namespace Aspose.ASPXpand.Tests
 			Assert.Equal("attachment;filename=" + file, page.Headers["Content-Disposition"]);
 			Assert.Contains("<td>Ann</td>", page.Html);
 			Assert.Contains("<td>Bob</td>", page.Html);
+			Assert.Contains("<td>Green</td>", page.Html);
 			Assert.DoesNotContain("<input", page.Html);
+			Assert.DoesNotContain("<select", page.Html);
 			Assert.DoesNotContain("<form", page.Html);
 		}
 

@@ -102,6 +102,7 @@ namespace ASPXpandSharp.Tests
 			Assert.Contains("AutoDropCombo(this,true)", page.Tag("cmbDE1"));
 			Assert.Contains("AutoDropCombo(this,false)", page.Tag("cmbDE2"));
 			Assert.Contains("t.value='This is a test of a fade message...';t.style.color='#FF0000'", page.Html);
+			Assert.Contains("on(t,'focus',end);on(t.form,'submit',end);", page.Html);
 			Assert.Contains("getElementById('txtDE5'),d='Default Message: Here you will see a fade message!'", page.Html);
 			Assert.Contains("BlinkControl('lblMsg','#E0FFFF',3);", page.Html);
 			Assert.Contains("t.value.toUpperCase()", page.Html);
@@ -135,6 +136,7 @@ namespace ASPXpandSharp.Tests
 			SitePage page = site.Get("frmVisFunc.aspx");
 
 			Assert.Contains("getElementById('txtVF1')", page.Tag("txtVF5"));
+			Assert.Contains("getElementById('cmdVF6');if(n&&!n.disabled)", page.Tag("cmdVF5"));
 			Assert.Contains("HighLightControl(this,true,'#FF0000')", page.Tag("txtVF5"));
 			Assert.Contains("ToolTipShow(event,'This is a test of the scrolling tool-tip','#0000CD','#00FFFF',10,'Verdana,Tahoma',90,false,200,true)", page.Tag("txtVF1"));
 			Assert.Contains("ToolTipBottomShow('<B>This is a bottom scrolling tool-tip!", page.Tag("txtVF2"));

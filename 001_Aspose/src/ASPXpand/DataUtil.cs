@@ -787,13 +787,13 @@ namespace Aspose.ASPXpand
 					// the replaced control.
 					control.Parent.Controls.Add(lb);
 
-					// If SelectedItem is not a string, the cast throws and the catch swallows it.
-					// The literal stays empty, but the control is still removed.
+					// The literal holds the selected item's text (a ListItem gives its Text); it
+					// stays empty when no item is selected. The control is removed either way.
 					try
 					{
-						lb.Text = (string)control.GetType()
+						lb.Text = Convert.ToString(control.GetType()
 							.GetProperty("SelectedItem")
-							.GetValue(control, null);
+							.GetValue(control, null));
 					}
 					catch
 					{

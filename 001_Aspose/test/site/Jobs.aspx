@@ -34,6 +34,7 @@
 <asp:DataGrid id="Grid" runat="server" AutoGenerateColumns="false">
 	<Columns>
 		<asp:TemplateColumn><ItemTemplate><asp:TextBox runat="server" Text='<%# Eval("Name") %>' /></ItemTemplate></asp:TemplateColumn>
+		<asp:TemplateColumn><ItemTemplate><asp:DropDownList runat="server"><asp:ListItem>Red</asp:ListItem><asp:ListItem Selected="true">Green</asp:ListItem></asp:DropDownList></ItemTemplate></asp:TemplateColumn>
 	</Columns>
 </asp:DataGrid>
 </form></body></html>
