@@ -32,6 +32,7 @@ http {
 		listen 127.0.0.1:$port;
 		root $site;
 		index Default.aspx;
+		charset utf-8; # Mono's host sends the pages with no charset
 		location / {
 			fastcgi_pass 127.0.0.1:$fcgi;
 			include /etc/nginx/fastcgi_params;

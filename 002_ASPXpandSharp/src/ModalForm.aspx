@@ -3,6 +3,7 @@
 <head><title>Modal Form</title></head>
 <body>
 <form id="Form1" runat="server">
+<p>Modal Form</p>
 <p><asp:Label ID="Label2" runat="server" Text="Name" /> <asp:TextBox ID="v1" runat="server" /></p>
 <p><asp:Label ID="Label3" runat="server" Text="Colour" /> <asp:TextBox ID="v2" runat="server" />
 <asp:DropDownList ID="DropDownList1" runat="server">

@@ -3,7 +3,7 @@
 <head><title>New Style Demo</title></head>
 <body>
 <form id="Form1" runat="server">
-<asp:Image ID="imgDef1" runat="server" />
+<p>New Style Demo <asp:Image ID="imgDef1" runat="server" /></p>
 <asp:Panel ID="Panel1" runat="server">
 <p><asp:Label ID="Label1" runat="server" Text="Text:" /> <asp:TextBox ID="TextBox1" runat="server" /></p>
 <asp:Button ID="Button1" runat="server" Text="Set Homepage" />

@@ -3,7 +3,8 @@
 <head><title>Letters only</title></head>
 <body>
 <form id="form1" runat="server">
-<p>Letters only: <asp:TextBox ID="TextBox1" runat="server" OnTextChanged="TextBox1_TextChanged" /></p>
+<p>Letters only</p>
+<p><asp:TextBox ID="TextBox1" runat="server" OnTextChanged="TextBox1_TextChanged" /></p>
 </form>
 </body>
 </html>

@@ -51,13 +51,14 @@ namespace ASPXpandSharp.Tests
 		[InlineData("NewStyleDemo.aspx", null)]
 		[InlineData("ModalForm.aspx", null)]
 		[InlineData("runchars.aspx", null)]
-		public void EveryPageShowsTheEvaluationMark(string path, string button)
+		public void EveryPageIsUtf8AndShowsTheEvaluationMark(string path, string button)
 		{
 			SitePage page = site.Get(path);
 			if (button != null)
 				page = site.Click(page, button);
 
 			Assert.Equal(200, page.Status);
+			Assert.Equal("text/html; charset=utf-8", page.Headers["Content-Type"]);
 			Assert.Matches("<span id=\"MustHave777\"[^>]*>ASPXpand - Evaluation Version</span>", page.Html);
 		}
 

@@ -3,7 +3,7 @@
 <head><title>Data Entry</title></head>
 <body>
 <form id="Form1" method="post" runat="server">
-<asp:Label ID="lblMsg" runat="server" Text="Enter the data and press Save." /><br />
+<p><asp:Label ID="lblMsg" runat="server" Text="Enter the data and press Save." /></p>
 <asp:Label ID="lblDE1" runat="server" Text="First Name" /> <asp:TextBox ID="txtDE1" runat="server" /><br />
 <asp:Label ID="lblDE2" runat="server" Text="Last Name" /> <asp:TextBox ID="txtDE2" runat="server" /><br />
 <asp:Label ID="lblDE3" runat="server" Text="Phone" /> <asp:TextBox ID="txtDE3" runat="server" /><br />
