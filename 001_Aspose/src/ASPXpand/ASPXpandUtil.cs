@@ -142,9 +142,9 @@ namespace Aspose.ASPXpand
 				
 				string eventName = CONTROL_EVENT.ToString();
 				
-				// A ';' is appended unless the trimmed block already starts with one, so "a()"
+				// A ';' is appended unless the trimmed block already ends with one, so "a()"
 				// becomes "a();" before being joined to other handlers.
-				if (!scriptBlock.Trim().StartsWith(";")) scriptBlock += ";";
+				if (!scriptBlock.Trim().EndsWith(";")) scriptBlock += ";";
 
 				// Attributes.Add replaces an existing value, so the new block is joined to the old
 				// one to keep earlier handlers: "a();" then "b();" give "a();b();". Attributes are
@@ -315,19 +315,20 @@ namespace Aspose.ASPXpand
 				string ret = "";
 				
 				// The style text is upper-cased before the search, so styleKey must be passed in
-				// upper case to match.
-				style = control.Attributes["style"].ToString().ToUpper();
+				// upper case to match. A control with no style attribute gives "".
+				style = (control.Attributes["style"] ?? "").ToUpper();
 
 				int pos = style.IndexOf(styleKey);
 				
 				if (pos>=0)
 				{
 					// With style "WIDTH:100PX;HEIGHT:20PX" and key "WIDTH", the value starts one
-					// past the key, skipping the colon, and runs to the ';', giving "100PX".
+					// past the key, skipping the colon, and runs to the ';' or the end, giving
+					// "100PX" and, for key "HEIGHT", "20PX".
 					int pos2 = style.IndexOf(";",pos+1);
 
 					if ( pos2 == -1)
-						ret = style.Substring( pos + styleKey.Length);				
+						ret = style.Substring( (pos+styleKey.Length)+1);				
 					else
 						ret = style.Substring( (pos+styleKey.Length)+1, pos2-(pos+styleKey.Length)-1);
 				}

@@ -76,8 +76,9 @@ namespace Aspose.ASPXpand
 			for (int len = 0; len < columnNames.Length; len++)
 			{
 				// Names are resolved through the column collection indexer, which returns null for
-				// a name it cannot find.
-				dataColumns[len] = sourceTable.Columns[columnNames[len]];
+				// a name it cannot find; such a name gets a column outside the table, so it is
+				// reported as missing.
+				dataColumns[len] = sourceTable.Columns[columnNames[len]] ?? new DataColumn(columnNames[len]);
 			}
 
 			return SelectColumns(sourceTable, dataColumns, true);
@@ -109,9 +110,10 @@ namespace Aspose.ASPXpand
 
 			DataColumn[] dataColumns = new DataColumn[columnNames.Length];
 
+			// As above, a name the table lacks gets a column outside the table.
 			for (int len = 0; len < columnNames.Length; len++)
 			{
-				dataColumns[len] = sourceTable.Columns[columnNames[len]];
+				dataColumns[len] = sourceTable.Columns[columnNames[len]] ?? new DataColumn(columnNames[len]);
 			}
 
 			return SelectColumns(sourceTable, dataColumns, include);
@@ -148,11 +150,12 @@ namespace Aspose.ASPXpand
 
 			dataTable.TableName = "SelectColumns";
 
-			// The array length assumes every listed column exists and appears once. Any slot left
-			// unfilled stays null, and a null entry later triggers the name check. For example,
-			// with columns A, B, C and include false, [A, X] gives length 2. Only A is deleted, so
-			// slot 1 stays null and X is then reported as missing.
-			int len = include ? sourceTable.Columns.Count - dataColumns.Length : dataColumns.Length;
+			// The array holds every column that can be deleted. Any slot left unfilled stays null,
+			// and a null entry later triggers the name check. For example, with columns A, B, C
+			// and include false, [A, X] gives length 2. Only A is deleted, so slot 1 stays null
+			// and X is then reported as missing. With include true, [A, X] deletes B and C, and
+			// slot 2 reports X.
+			int len = include ? sourceTable.Columns.Count : dataColumns.Length;
 			string[] deleteColumns = new string[len];
 			int col = 0;
 
@@ -290,9 +293,9 @@ namespace Aspose.ASPXpand
 					values = new object[ct];
 					Array.Copy(dr.ItemArray, values, ct);
 
-					// Each hash keeps only the first row that produced it. Later rows with that
-					// hash are compared against that stored row alone.
-					htTable.Add(code, dr.ItemArray);
+					// Each hash keeps the list of the different rows that produced it. Later rows
+					// with that hash are compared against each of them.
+					htTable.Add(code, new ArrayList(new object[] { dr.ItemArray }));
 					// The clone keeps the source's primary key. When a key exists, LoadDataRow
 					// updates the row with the same key instead of adding one. Passing true leaves
 					// rows in the Unchanged state.
@@ -300,12 +303,16 @@ namespace Aspose.ASPXpand
 				}
 				else
 				{
-					object[] o = (object[])htTable[code];
+					ArrayList rows = (ArrayList)htTable[code];
+					bool found = false;
+					foreach (object[] o in rows)
+						found = found || RowEqual(dr.ItemArray, o);
 
 					// RowEqual treats null or DBNull as unequal even to itself, so rows containing
 					// such values are never dropped as duplicates.
-					if (! RowEqual(dr.ItemArray, o))
+					if (! found)
 					{
+						rows.Add(dr.ItemArray);
 						values = new object[ct];
 						Array.Copy(dr.ItemArray, values, ct);
 						newDataTable.LoadDataRow(values, true);
@@ -842,6 +849,7 @@ namespace Aspose.ASPXpand
             ASPXpandUtil.DemoMark(page);
             if (dataSet != null)
             {
+                FileStream fileStream = null;
                 try
                 {
                     //Prepare file system to export data to XML file
@@ -849,7 +857,7 @@ namespace Aspose.ASPXpand
                     string exportPathCurrent = page.MapPath(exportPath);
                     // FileMode.Create overwrites an existing file. The path is a virtual path
                     // resolved through MapPath against the page.
-                    FileStream fileStream = new FileStream(exportPathCurrent, FileMode.Create);
+                    fileStream = new FileStream(exportPathCurrent, FileMode.Create);
 
                     // Encoding.Unicode is UTF-16 and writes a byte order mark.
                     XmlTextWriter streamWriter = new XmlTextWriter(fileStream, System.Text.Encoding.Unicode);
@@ -870,6 +878,8 @@ namespace Aspose.ASPXpand
                 }
                 finally
                 {
+                    // The file is released even when WriteXml fails partway.
+                    if (fileStream != null) fileStream.Close();
                 }
             }
             return returnValue;
