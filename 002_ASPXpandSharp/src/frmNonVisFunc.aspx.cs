@@ -20,8 +20,10 @@ namespace ASPXpandSharp {
 			int intCount;
 			
 			// The button caption holds the timer state: "Stop…" means running. The caption must be
-			// at least four characters long, or Substring throws.
-			if (cmdNVF1.Text.Substring(0, 4) == "Stop") {
+			// at least four characters long, or Substring throws. Only the timer's own postback
+			// counts: the click that stops the timer posts the button and neither counts nor
+			// re-arms it.
+			if (cmdNVF1.Text.Substring(0, 4) == "Stop" && Request.Form[cmdNVF1.UniqueID] == null) {
 				// txtNVF1 must hold an integer, or Convert.ToInt32 throws. Each timed refresh adds
 				// 1 and re-arms the timer for 3000 ms.
 				intCount = Convert.ToInt32(txtNVF1.Text) + 1;
@@ -45,8 +47,7 @@ namespace ASPXpandSharp {
 		}
 		
 		private void cmdNVF1_Click(object sender, System.EventArgs e) {        
-			// Page_Load runs before this handler, so the postback that stops the timer has already
-			// counted once more.
+			// Page_Load runs before this handler, but skips the count on this button's own postback.
 			if (cmdNVF1.Text.Substring(0, 4) == "Stop") {
 				cmdNVF1.Text = "Start Timer";
 				cmdDemo.Visible = true;

@@ -215,7 +215,7 @@ namespace ASPXpandSharp.Tests
 
 			page = site.Click(site.Click(page, "cmdNVF1"), null);
 			Assert.Contains("value=\"Start Timer\"", page.Tag("cmdNVF1"));
-			Assert.Contains("value=\"3\"", page.Tag("txtNVF1"));
+			Assert.Contains("value=\"2\"", page.Tag("txtNVF1"));
 			Assert.DoesNotContain("setTimeout", page.Html);
 		}
 

@@ -27,8 +27,9 @@ Public Class frmNonVisFunc
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The button caption doubles as the timer state; any caption starting with "Stop" counts
-        ' as running, so renaming it breaks both handlers.
-        If Left$(cmdNVF1.Text, 4) = "Stop" Then
+        ' as running, so renaming it breaks both handlers. Only the timer's own postback counts:
+        ' the click that stops the timer posts the button and neither counts nor re-arms it.
+        If Left$(cmdNVF1.Text, 4) = "Stop" AndAlso Request.Form(cmdNVF1.UniqueID) Is Nothing Then
             ' Val reads an empty or non-numeric box as 0, so counting then starts at 1.
             txtNVF1.Text = CStr(Val(txtNVF1.Text) + 1)
             ' Re-armed on every load while running; only the first interval is 500 ms.
