@@ -42,7 +42,7 @@ namespace Aspose.ASPXpand
 		public readonly static string CHECK_IF_CAPS_ON="CheckCapsIfOn";
 		public readonly static string CHECK_IF_CAPS_OFF="CheckCapsIfOff";
 
-		public readonly static string CLOS_EPAGE="ClosePage";
+		public readonly static string CLOSE_PAGE="ClosePage";
 		public readonly static string CLOSE_PAGE_NO_ALERT="ClosePageNoAlert";
 		public readonly static string CLOSE_PAGE_ONLY_SCRIPT="ClosePageOnlyScript";
 
@@ -93,7 +93,7 @@ namespace Aspose.ASPXpand
 
 		public readonly static string SET_SELECTED_TEXT="SetSelectedText";
 		public readonly static string SET_FOCUS="SetFocus";
-		public readonly static string SET_FOCUS_AND_SELETED="SetFocusAndSeleted";
+		public readonly static string SET_FOCUS_AND_SELECTED="SetFocusAndSeleted";
 
 		public readonly static string SET_TIMER="SetTimer";
 		public readonly static string SETUP_AUTOCOMPLETE_FUNCTION="SetupAutoCompleteFunction";

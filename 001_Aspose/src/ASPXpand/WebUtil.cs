@@ -334,7 +334,7 @@ namespace Aspose.ASPXpand
 		/// <param name="selectText">Whether the text of the control is selected.</param>
 		public static void SetFocus(Page page, WebControl webControl, bool selectText)
 		{
-			ASPXpandUtil.AppendJavaScript(page, selectText ? ScriptName.SET_FOCUS_AND_SELETED : ScriptName.SET_FOCUS,
+			ASPXpandUtil.AppendJavaScript(page, selectText ? ScriptName.SET_FOCUS_AND_SELECTED : ScriptName.SET_FOCUS,
 				new string[] { webControl.ClientID }, "SetFocus");
 		}
 
@@ -484,7 +484,7 @@ namespace Aspose.ASPXpand
 		/// <param name="message">The message.</param>
 		public static void ClosePage(Page page, string message)
 		{
-			ASPXpandUtil.AppendJavaScript(page, ScriptName.CLOS_EPAGE, new string[] { Safe(message) }, "ClosePage");
+			ASPXpandUtil.AppendJavaScript(page, ScriptName.CLOSE_PAGE, new string[] { Safe(message) }, "ClosePage");
 		}
 
 		/// <summary>
