@@ -51,9 +51,6 @@ namespace ASPXpandSharp
 		/// </summary>
 		private void Page_Load(object sender, System.EventArgs e)
 		{
-			System.Drawing.Color cr1 = System.Drawing.Color.Red;
-			System.Drawing.Color cw1 = System.Drawing.Color.White;
-
 			WebUtil.ForceUpperCase(this);
 			// The order of the ID array is the tab order. Entries are matched by control ID
 			// string, so renaming a control means updating this list.
@@ -68,7 +65,7 @@ namespace ASPXpandSharp
 			WebUtil.SetupAutoComplete(txtDE8, cmbDE2, false, true);
 			WebUtil.SetupAutoDropCombo(cmbDE1);
 			WebUtil.SetupAutoDropCombo(cmbDE2);
-			WebUtil.ShowFadeMessage(txtDE5, "This is a test of a fade message...", cr1, cw1, 3); 
+			WebUtil.ShowFadeMessage(txtDE5, "This is a test of a fade message...", Color.Red, Color.White, 3); 
 			WebUtil.DisplayTempDescription(txtDE5, "Default Message: Here you will see a fade message!");
 			WebUtil.ConfirmToSubmit(cmdDE2, "Are you sure you wish to cancel?");
 

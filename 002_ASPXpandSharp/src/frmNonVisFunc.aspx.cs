@@ -28,7 +28,7 @@ namespace ASPXpandSharp {
 				// 1 and re-arms the timer for 3000 ms.
 				intCount = Convert.ToInt32(txtNVF1.Text) + 1;
 				
-				txtNVF1.Text = Convert.ToString((intCount));
+				txtNVF1.Text = Convert.ToString(intCount);
 				WebUtil.SetTimer(this.Page, 3000);
 			}
 		}

@@ -564,8 +564,7 @@ namespace Aspose.ASPXpand
 				// digits: Color.FromArgb(128, 255, 0, 16) gives 0x80FF0010, masked to 0xFF0010,
 				// "#FF0010". Pure blue gives "#0000FF".
 				int iColor = myColor.ToArgb();
-				string hexSTR = String.Format("#{0:X6}", (iColor & 0xFFFFFF));
-				return hexSTR;
+				return String.Format("#{0:X6}", (iColor & 0xFFFFFF));
 			}
 
 			///

@@ -901,8 +901,6 @@ namespace Aspose.ASPXpand
             {
                 loopStr = stringValue.Substring(i, 1);
 
-                Char.Parse(loopStr.Substring(0, 1));
-
                 // Only ASCII '0' to '9' are kept, in order. For example, "a1b2" gives "12", and a
                 // string with no digits gives "". A null string throws.
                 if ((Char.Parse(loopStr.Substring(0, 1)) >= '0')

@@ -195,9 +195,9 @@ namespace Aspose.ASPXpand
 		/// Returns the first manifest resource whose name contains partialName.
 		/// </summary>
 		///
-		private Stream GetResourceByPartialName(System.Reflection.Assembly assembly1, string partialName)
+		private Stream GetResourceByPartialName(System.Reflection.Assembly assembly, string partialName)
 		{
-			string[] names = assembly1.GetManifestResourceNames();
+			string[] names = assembly.GetManifestResourceNames();
 
 			for (int i=0; i<=names.Length-1; i++)
 			{
@@ -206,8 +206,7 @@ namespace Aspose.ASPXpand
 				// manifest names decides when several match.
 				if (name.IndexOf(partialName) != -1)
 				{
-					Stream stream = assembly1.GetManifestResourceStream(name);
-					return stream;
+					return assembly.GetManifestResourceStream(name);
 				}
 			}
 			
